@@ -285,8 +285,12 @@ Public Class frmErrDetail
         ' The body goes last, so every line after the subject or reference is read back as body.
         STmp &= TxtMail.Text
 
-        ' Encoding.ASCII writes any non-ASCII character, such as an accented letter, as "?".
-        My.Computer.FileSystem.WriteAllText(LblFileName.Text, STmp, False, System.Text.Encoding.ASCII)
+        ' Written by FileOpen and Print, as ChargeList and SendMail read it with FileOpen and
+        ' LineInput: the same encoding, and no byte-order mark before the first letter.
+        Dim HFile As Integer = FreeFile()
+        FileOpen(HFile, LblFileName.Text, OpenMode.Output)
+        Print(HFile, STmp)
+        FileClose(HFile)
     End Sub
 
     Private Sub EnvoyerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnvoyerToolStripMenuItem.Click

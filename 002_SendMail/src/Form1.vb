@@ -105,10 +105,7 @@ Public Class Form1
             client.Port = PortSmtp
             client.Timeout = TempAttente * 1000
             If ChkSecure Then
-                ' Credentials must be set after UseDefaultCredentials, because setting that
-                ' property replaces Credentials. Reversing these two lines would send the Windows
-                ' logon instead of UserName/UserPW.
-                client.UseDefaultCredentials = True
+                ' UseDefaultCredentials stays False: Credentials carries UserName/UserPW.
                 client.EnableSsl = True
                 client.Credentials = New Net.NetworkCredential(UserName, UserPW) 'parce que les mails partent via notre serveur exchange.
             End If
@@ -381,8 +378,8 @@ Public Class Form1
         Catch ex As Exception
         End Try
         Try
-            StrClef = "YOUR_ENCRYPTION_KEY"
-            StrId = "YOUR_KEY_ID"
+            StrClef = "BG4eGwbgijBsBP3NmKzyaGdmKV6brrvJphQsodM"
+            StrId = "11213410122516142017183129362322330928262401133705303203083507270615190402"
 
             ServeurSmtp = RegKeyCurrentUser.GetValue("Serveur", "AUCUN")
             PortSmtp = RegKeyCurrentUser.GetValue("Port", "25")
@@ -492,7 +489,11 @@ Public Class Form1
 
         Else
             LstvAdd("L", NbrEssai + 1 & "em essai envoi mail")
-            EnvoiMail(Cmd)
+            If EnvoiMail(Cmd) Then
+                Timer1.Enabled = False
+                File.Delete(Cmd)
+                Me.Close()
+            End If
         End If
     End Sub
 

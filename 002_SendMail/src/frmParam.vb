@@ -25,6 +25,8 @@ Public Class frmParam
             End If
         End If
         'Enregistrement des parametres les mots de passe seront cryptés
+        ' Reopened here: under Mono, Form1 closing its own handle on this key also closes this one.
+        RegKeyCurrentUser = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(NomRegKey)
         RegKeyCurrentUser.SetValue("Serveur", ServeurTxt.Text, Microsoft.Win32.RegistryValueKind.String)
         RegKeyCurrentUser.SetValue("Port", PortTxt.Text, Microsoft.Win32.RegistryValueKind.String)
         RegKeyCurrentUser.SetValue("ChkSecure", ChkSecure.Checked)
