@@ -119,7 +119,7 @@ Public Class GesErreurTests
         Using serveur As New ServeurSmtp(2541)
             Regler("127.0.0.1", serveur.Port)
             Dim sujet = Unique("G6-")
-            Dim mail = Fichier(Unique("g6") & ".mail", "E" & vbTab & "exp@example.com", "D" & vbTab & "dest@example.com", "S" & vbTab & sujet, "Corps")
+            Dim mail = FichierMail("dest@example.com", sujet)
             Dim log = Journal(Temp, "dest@example.com", mail)
             Forms.FrmErrSnd.Show()
             Forms.frmErrDetail.ChargeList(log)
@@ -135,7 +135,7 @@ Public Class GesErreurTests
 
     <Fact>
     Public Sub G7_SupprimerEffaceJournalEtFichierMail()
-        Dim mail = Fichier(Unique("g7") & ".mail", "E" & vbTab & "exp@example.com", "D" & vbTab & "dest@example.com", "S" & vbTab & "G7")
+        Dim mail = FichierMail("dest@example.com", "G7")
         Dim log = Journal(Temp, "dest@example.com", mail)
         Dim d = Forms.frmErrDetail
         d.ChargeList(log)

@@ -28,6 +28,13 @@ Module Outils
         Return chemin
     End Function
 
+    ''' <summary>A mail file from exp@example.com to one address, with a subject, the other lines
+    ''' given, then a body line.</summary>
+    Public Function FichierMail(dest As String, sujet As String, ParamArray autres() As String) As String
+        Dim lignes = {"E" & vbTab & "exp@example.com", "D" & vbTab & dest, "S" & vbTab & sujet}.Concat(autres)
+        Return Fichier(Unique("mail") & ".mail", lignes.Concat({"Corps"}).ToArray())
+    End Function
+
     Public Function Unique(prefixe As String) As String
         Return prefixe & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
@@ -77,18 +84,17 @@ Module Outils
     End Function
 End Module
 
-''' <summary>An SMTP server on this machine (Debian's aiosmtpd) that keeps what it gets in a
-''' maildir. With a script (and its arguments), that script is the server.</summary>
+''' <summary>The tests' SMTP server (smtp_test.py), on 127.0.0.1, keeping what it gets in a
+''' maildir. With a user and a password, it asks for STARTTLS and AUTH.</summary>
 Public Class ServeurSmtp
     Implements IDisposable
     Public ReadOnly Port As Integer
     Private ReadOnly Boite As String = Path.Combine(Temp, Unique("maildir"))
     Private ReadOnly Proc As Process
 
-    Public Sub New(port As Integer, Optional script As String = Nothing)
+    Public Sub New(port As Integer, Optional identite As String = "")
         Me.Port = port
-        Dim arguments = "-m aiosmtpd -n -c aiosmtpd.handlers.Mailbox " & Boite & " -l 127.0.0.1:" & port
-        If script IsNot Nothing Then arguments = Path.Combine(Dossier, script) & " " & port & " " & Boite
+        Dim arguments = Path.Combine(Dossier, "smtp_test.py") & " " & port & " " & Boite & " " & identite
         Proc = Process.Start(New ProcessStartInfo("/usr/bin/python3", arguments) With {.UseShellExecute = False})
         Attendre(Function() Ouvert(), 15)
     End Sub

@@ -61,6 +61,9 @@ Public Class SendMailTests
         param.TxtMp2.Text = "Mot de passe é 1"
         param.OkBtn.PerformClick()
         Assert.True(param.IsDisposed)
+        Using k = Registry.CurrentUser.OpenSubKey("Software\Elletia\SendMail")
+            Assert.EndsWith("\SendMail.Exe", k.GetValue("Programme"))
+        End Using
 
         ' Form1_Load reads the settings back, the password through DeCrypeMP.
         Dim form1 = SendMail.My.MyProject.Forms.Form1
@@ -75,7 +78,7 @@ Public Class SendMailTests
 
     <Fact>
     Public Sub S3_EnvoiAuthentifieEnStartTls()
-        Using serveur As New ServeurSmtp(2533, "smtp_auth.py utilisateur MotDePasse3")
+        Using serveur As New ServeurSmtp(2533, "utilisateur MotDePasse3")
             Regler("localhost", serveur.Port)
             SendMail.My.MyProject.Forms.Form1.Show()
             Dim param = SendMail.My.MyProject.Forms.frmParam
@@ -87,7 +90,7 @@ Public Class SendMailTests
             param.OkBtn.PerformClick()
 
             Dim sujet = Unique("S3-")
-            Dim mail = Fichier(Unique("s3") & ".mail", "E" & vbTab & "exp@example.com", "D" & vbTab & "dest@example.com", "S" & vbTab & sujet, "Corps")
+            Dim mail = FichierMail("dest@example.com", sujet)
             Assert.True(Lancer("SendMail.Exe", mail).WaitForExit(30000))
             Assert.Single(serveur.Recus(sujet))
             Assert.False(File.Exists(mail))
@@ -98,7 +101,7 @@ Public Class SendMailTests
     Public Sub S4_UnEssaiQuiReussitEnvoieUneFoisEtFerme()
         Regler("127.0.0.1", 2534)
         Dim sujet = Unique("S4-")
-        Dim mail = Fichier(Unique("s4") & ".mail", "E" & vbTab & "exp@example.com", "D" & vbTab & "dest@example.com", "S" & vbTab & sujet, "Corps")
+        Dim mail = FichierMail("dest@example.com", sujet)
         Dim p = Lancer("SendMail.Exe", mail)
         Threading.Thread.Sleep(2000)
         Using serveur As New ServeurSmtp(2534)
@@ -109,26 +112,55 @@ Public Class SendMailTests
     End Sub
 
     <Fact>
+    Public Sub S4_ParametrageRelanceLesEssaisAvecLesNouveauxParametres()
+        Using serveur As New ServeurSmtp(2538)
+            Regler("127.0.0.1", 2539)
+            Dim sujet = Unique("S4-")
+            Dim mail = FichierMail("dest@example.com", sujet)
+            Dim form1 = EchecDansLaFenetre(mail)
+            Assert.True(form1.Timer1.Enabled)
+            Repondre(Sub(f)
+                         Dim param = DirectCast(f, SendMail.frmParam)
+                         param.PortTxt.Text = serveur.Port.ToString
+                         param.OkBtn.PerformClick()
+                     End Sub)
+            form1.BtnParame.PerformClick()
+            Assert.True(Attendre(Function() form1.IsDisposed, 15))
+            Assert.Single(serveur.Recus(sujet))
+            Assert.False(File.Exists(mail))
+            SendMail.My.MyProject.Forms.frmParam.Close()
+        End Using
+    End Sub
+
+    ''' <summary>Shows Form1 as the program does, then hands it the mail file as Form1_Load does
+    ''' (the test host has no mail file on its command line): the first send fails.</summary>
+    Private Function EchecDansLaFenetre(mail As String) As SendMail.Form1
+        Dim form1 = SendMail.My.MyProject.Forms.Form1
+        form1.Show()
+        form1.GetType().GetField("Cmd", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(form1, mail)
+        Assert.True(Appeler(form1, "ReadFile", mail))
+        Assert.False(Appeler(form1, "EnvoiMail", mail))
+        Return form1
+    End Function
+
+    <Fact>
     Public Sub S5_AdresseCorrigeeDansLaFenetre()
         Using serveur As New ServeurSmtp(2535)
             Regler("127.0.0.1", serveur.Port)
-            Dim sujet = Unique("S5-")
-            Dim mail = Fichier(Unique("s5") & ".mail", "E" & vbTab & "exp@example.com", "D" & vbTab & "pas une adresse", "S" & vbTab & sujet, "Corps")
-            ' Form1_Load runs as in the program; the test host has no mail file on its command
-            ' line, so the file is handed to ReadFile and EnvoiMail as Form1_Load does.
-            Dim form1 = SendMail.My.MyProject.Forms.Form1
-            form1.Show()
-            form1.GetType().GetField("Cmd", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(form1, mail)
-            Assert.True(Appeler(form1, "ReadFile", mail))
-            Assert.False(Appeler(form1, "EnvoiMail", mail))
-            Assert.True(form1.TxtDest.Visible)
-            Assert.Equal("pas une adresse", form1.TxtDest.Text)
+            ' A malformed address (error 13), then a mailbox that the server refuses.
+            For Each adresse In {"pas une adresse", "refuse@example.com"}
+                Dim sujet = Unique("S5-")
+                Dim mail = FichierMail(adresse, sujet)
+                Dim form1 = EchecDansLaFenetre(mail)
+                Assert.True(form1.TxtDest.Visible)
+                Assert.Equal(adresse, form1.TxtDest.Text)
 
-            form1.TxtDest.Text = "corrige@example.com"
-            form1.BtnOk.PerformClick()
-            Assert.True(form1.IsDisposed)
-            Assert.Contains("X-RcptTo: corrige@example.com", Assert.Single(serveur.Recus(sujet)))
-            Assert.False(File.Exists(mail))
+                form1.TxtDest.Text = "corrige@example.com"
+                form1.BtnOk.PerformClick()
+                Assert.True(form1.IsDisposed)
+                Assert.Contains("X-RcptTo: corrige@example.com", Assert.Single(serveur.Recus(sujet)))
+                Assert.False(File.Exists(mail))
+            Next
         End Using
     End Sub
 
@@ -136,7 +168,7 @@ Public Class SendMailTests
     Public Sub S6_EchecAvecXLaisseUnJournalEtLanceLaGestionDErreur()
         Regler("127.0.0.1", 2536)
         Dim avant = Directory.GetFiles(Temp, "SndMail*.Err")
-        Dim mail = Fichier(Unique("s6") & ".mail", "E" & vbTab & "exp@example.com", "D" & vbTab & "dest6@example.com", "S" & vbTab & "S6", "X" & vbTab & "REF6", "Corps")
+        Dim mail = FichierMail("dest6@example.com", "S6", "X" & vbTab & "REF6")
         Assert.True(Lancer("SendMail.Exe", mail).WaitForExit(30000))
         Dim journal = Assert.Single(Directory.GetFiles(Temp, "SndMail*.Err").Except(avant))
         Dim texte = File.ReadAllText(journal)

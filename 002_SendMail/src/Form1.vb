@@ -114,10 +114,12 @@ Public Class Form1
             EnvoiMail = True
         Catch ex As SmtpFailedRecipientException
             LstvAdd("E", "Erreur EnvoiMail1=" & ex.Message)
+            ' Mono reports each refused recipient in InnerExceptions, its address without brackets.
+            If TypeOf ex Is SmtpFailedRecipientsException Then ex = CType(ex, SmtpFailedRecipientsException).InnerExceptions(0)
             If ex.StatusCode = SmtpStatusCode.MailboxUnavailable Then
                 'Saisie du mail du destinataire en erreurs
                 Try
-                    TxtDest.Text = ex.FailedRecipient.Substring(1, ex.FailedRecipient.Length - 2)
+                    TxtDest.Text = ex.FailedRecipient.Trim("<"c, ">"c)
                 Catch ex2 As Exception
                     LstvAdd("E", "Erreur EnvoiMail2=" & ex.Message)
                     LstvAdd("E", "Erreur EnvoiMail2=" & ex.FailedRecipient)
@@ -503,6 +505,8 @@ Public Class Form1
         ' Encours tells other forms a dialog is in progress.
         Timer1.Enabled = False
         frmParam.ShowDialog()
+        ' frmParam ends the dialog by Hide, which leaves this form disabled under Mono.
+        Me.Enabled = True
         Timer1.Enabled = True
         Encours = False
     End Sub
