@@ -132,6 +132,19 @@ Public Class SendMailTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub S4_AbandonEssaiArreteLesEssais()
+        Regler("127.0.0.1", 2539)
+        Dim mail = FichierMail("dest@example.com", Unique("S4-"))
+        Dim form1 = EchecDansLaFenetre(mail)
+        form1.BtnAbandon.PerformClick()
+        Assert.True(Attendre(Function() Not form1.Timer1.Enabled, 10))
+        Assert.Equal("Abandon aprés 1 essais", form1.LstV.Items(form1.LstV.Items.Count - 1).SubItems(1).Text)
+        Assert.True(File.Exists(mail))
+        form1.Close()
+        File.Delete(mail)
+    End Sub
+
     ''' <summary>Shows Form1 as the program does, then hands it the mail file as Form1_Load does
     ''' (the test host has no mail file on its command line): the first send fails.</summary>
     Private Function EchecDansLaFenetre(mail As String) As SendMail.Form1
