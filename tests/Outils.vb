@@ -40,7 +40,7 @@ Module Outils
     End Function
 
     ''' <summary>Starts one of the built programs, as Shell does.</summary>
-    Public Function Lancer(programme As String, Optional arguments As String = "") As Process
+    Public Function Lancer(programme As String, arguments As String) As Process
         Return Process.Start(New ProcessStartInfo(Path.Combine(Dossier, programme), arguments) With {.UseShellExecute = False})
     End Function
 
