@@ -137,6 +137,8 @@ Public Class GesErreurTests
     Public Sub G7_SupprimerEffaceJournalEtFichierMail()
         Dim mail = FichierMail("dest@example.com", "G7")
         Dim log = Journal(Temp, "dest@example.com", mail)
+        Forms.FrmErrSnd.Show()
+        Assert.Contains(Lignes(), Function(l) l(2) = Path.GetFileName(log))
         Dim d = Forms.frmErrDetail
         d.ChargeList(log)
         d.Show()
@@ -144,6 +146,8 @@ Public Class GesErreurTests
         Assert.True(d.IsDisposed)
         Assert.False(File.Exists(log))
         Assert.False(File.Exists(mail))
+        Assert.DoesNotContain(Lignes(), Function(l) l(2) = Path.GetFileName(log))
+        Forms.FrmErrSnd.Close()
     End Sub
 
     <Fact>

@@ -257,6 +257,9 @@ Public Class frmErrDetail
             MsgBox(ex.Message(), MsgBoxStyle.Critical, "SupprimerToolStripMenuItem_Click")
         End Try
         Me.Close()
+
+        ' on recharge la liste des erreurs
+        FrmErrSnd.ChargeList(FrmErrSnd.LastFolder)
     End Sub
 
     Private Sub CorrigerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CorrigerToolStripMenuItem.Click
