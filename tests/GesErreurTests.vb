@@ -112,6 +112,19 @@ Public Class GesErreurTests
         Assert.Equal("exp@example.com", Forms.frmErrDetail.TxtExped.Text)
         File.Delete(mail)
         File.Delete(log)
+
+        ' An empty subject stays a header: saved twice, the file is written as it was read.
+        Dim vide = Fichier(Unique("g5") & ".mail", "E" & vbTab & "exp@example.com", "S" & vbTab, "Corps")
+        log = Journal(Temp, "x@example.com", vide)
+        For n = 1 To 2
+            Forms.frmErrDetail.ChargeList(log)
+            Forms.frmErrDetail.Show()
+            Forms.frmErrDetail.CorrigerToolStripMenuItem.PerformClick()
+        Next
+        Forms.frmErrDetail.Close()
+        Assert.Equal({"E" & vbTab & "exp@example.com", "S" & vbTab, "Corps"}, File.ReadAllLines(vide))
+        File.Delete(vide)
+        File.Delete(log)
     End Sub
 
     <Fact>
@@ -119,12 +132,18 @@ Public Class GesErreurTests
         Using serveur As New ServeurSmtp(2541)
             Regler("127.0.0.1", serveur.Port)
             Dim sujet = Unique("G6-")
-            Dim mail = FichierMail("dest@example.com", sujet)
+            ' A mail file whose name holds spaces, two in a row: Mono joins split arguments with one.
+            Dim mail = Fichier(Unique("g6  mail ") & ".mail", "E" & vbTab & "exp@example.com", "D" & vbTab & "dest@example.com", "S" & vbTab & sujet, "Corps")
             Dim log = Journal(Temp, "dest@example.com", mail)
             Forms.FrmErrSnd.Show()
             Forms.frmErrDetail.ChargeList(log)
             Forms.frmErrDetail.Show()
+            ' SendMail stays open on a mail file that it can't find: it is ended after 30 s.
+            Dim fin As New Threading.ManualResetEvent(False)
+            Dim guet As New Threading.Thread(Sub() If Not fin.WaitOne(30000) Then Arreter("[/\\\\]SendMail.Exe"))
+            guet.Start()
             Forms.frmErrDetail.EnvoyerToolStripMenuItem.PerformClick()
+            fin.Set()
             Assert.Single(serveur.Recus(sujet))
             Assert.False(File.Exists(log))
             Assert.False(File.Exists(mail))

@@ -85,9 +85,9 @@ Public Class frmErrDetail
 
                 Do While Not EOF(HFile)
                     FileLine = LineInput(HFile)
-                    ' Only lines longer than 2 characters can be headers. A line of exactly 2
-                    ' characters, such as a letter and a tab, goes into the body.
-                    If FileLine.Length > 2 Then
+                    ' Lines of 2 characters or more can be headers, as SendMail reads them: a
+                    ' letter and a tab alone is a header with an empty value.
+                    If FileLine.Length > 1 Then
                         Select Case FileLine.Chars(1)
                             Case vbTab
                                 Select Case FileLine.Chars(0)
@@ -299,7 +299,7 @@ Public Class frmErrDetail
     Private Sub EnvoyerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnvoyerToolStripMenuItem.Click
         Dim sCmd As String
 
-        sCmd = FrmErrSnd.PgmSendMail + " " + LblFileName.Text
+        sCmd = FrmErrSnd.PgmSendMail + " """ + LblFileName.Text + """"
 
         Try
             ' Wait = True blocks until the sending program exits, so the log is only deleted after
