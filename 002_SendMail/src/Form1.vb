@@ -41,6 +41,7 @@ Public Class Form1
     End Sub
     Private Function EnvoiMail(ByVal FileName As String) As Boolean
         Dim client As New SmtpClient
+        Dim msg As MailMessage = Nothing
         Dim i As Integer
 
         ' Counts every attempt, including Timer1 and BtnOk resends. Timer1_Tick stops once it
@@ -53,7 +54,7 @@ Public Class Form1
             ' Collection is 1-based. The first recipient goes in the constructor and the rest are
             ' added from index 2. With no D line, Item(1) throws and the generic catch below
             ' starts the retry timer.
-            Dim msg As New MailMessage(Expediteur, cDestinataire.Item(1), Sujet, Texte & vbCrLf)
+            msg = New MailMessage(Expediteur, cDestinataire.Item(1), Sujet, Texte & vbCrLf)
             If cDestinataire.Count > 1 Then
                 For i = 2 To cDestinataire.Count
                     msg.To.Add(cDestinataire.Item(i).ToString.Trim)
@@ -95,6 +96,7 @@ Public Class Form1
             End If
 
             msg.IsBodyHtml = BodyHtml
+            If AdrRetour.Length > 0 Then msg.ReplyToList.Add(AdrRetour)
             If AccuseRec = True Then
                 msg.Headers.Add("Return-Receipt-To", RetourAdresseAR(Expediteur))
                 msg.Headers.Add("Errors-To", Expediteur)
@@ -154,6 +156,9 @@ Public Class Form1
             EnvoiMail = False
         End Try
         Try
+            ' Releases the attachments' files, which each attempt opens again. Mono's
+            ' MailMessage.Dispose leaves them open.
+            If msg IsNot Nothing Then msg.Attachments.Dispose()
             client.Dispose()
         Catch Ex As Exception
             LstvAdd("E", "Erreur smtp.Dispose=" & Ex.Message)
@@ -281,6 +286,7 @@ Public Class Form1
             ' i is 1 before the open, 2 after it, then +1 per line read. Etape=5 therefore means
             ' the failure came after the third line was read.
             LstvAdd("E", " ReadFile Etape=" & CStr(i) & "Erreur=" & Err.Number & " " & Err.Description)
+            FileClose(srFile)
             ReadFile = False
             AfficheEcran = True
         End Try

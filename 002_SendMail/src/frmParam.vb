@@ -53,6 +53,8 @@ Public Class frmParam
                 End Try
             End If
         End If
+        ' What the registry now holds, for the next save while the form is only hidden.
+        Secure = ChkSecure.Checked
         RegKeyCurrentUser.SetValue("Programme", My.Application.Info.DirectoryPath & "\SendMail.Exe")
         If Form1.Encours Then
             'mise a jour parametre reseau
