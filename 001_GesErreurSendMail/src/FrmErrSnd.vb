@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 Public Class FrmErrSnd
 
     Dim IndexItem As Integer
-    Dim EnCOurs As Boolean
+    Dim Encours As Boolean
     Public LastFolder As String
     Dim StrErreur As String
     Public PgmSendMail As String
@@ -53,8 +53,8 @@ Public Class FrmErrSnd
 
     Public Sub ChargeList(ByVal Dossier As String)
         Try
-            ' Reloading is skipped while a deletion has set EnCOurs.
-            If EnCOurs Then
+            ' Reloading is skipped while a deletion has set Encours.
+            If Encours Then
                 Exit Sub
             End If
             LastFolder = Dossier
@@ -76,7 +76,7 @@ Public Class FrmErrSnd
                 ' Subitem 2 holds the file name. The detail and delete handlers rebuild the path
                 ' from it and LastFolder.
                 itm.SubItems.Add(My.Computer.FileSystem.GetFileInfo(foundFile).Name)
-                itm.SubItems.Add(StrErreur.ToString)
+                itm.SubItems.Add(StrErreur)
 
                 LstView.Items.Add(itm)
 
@@ -150,7 +150,7 @@ Public Class FrmErrSnd
         Dim itm As ListViewItem
         Dim sFileName As String
 
-        EnCOurs = True
+        Encours = True
         If MsgBox("Voulez vous tout supprimer", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
 
             For Each itm In LstView.Items()
@@ -164,7 +164,7 @@ Public Class FrmErrSnd
                 End Try
             Next
         End If
-        EnCOurs = False
+        Encours = False
         ChargeList(LastFolder)
 
     End Sub
@@ -175,7 +175,7 @@ Public Class FrmErrSnd
         If IndexItem < 0 Then
             Exit Sub
         End If
-        EnCOurs = True
+        Encours = True
 
         If MsgBox("Voulez vous supprimer cette ligne", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
             SFileName = LastFolder & "\" & LstView.Items(Me.IndexItem).SubItems(2).Text
@@ -185,7 +185,7 @@ Public Class FrmErrSnd
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "SupprimerSelectionToolStripMenuItem_Click")
             End Try
         End If
-        EnCOurs = False
+        Encours = False
         ChargeList(LastFolder)
 
     End Sub

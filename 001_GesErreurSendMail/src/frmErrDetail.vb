@@ -115,7 +115,7 @@ Public Class frmErrDetail
                                     Case "R"
                                         ' Keeps the whole line, letter and tab included, for the
                                         ' same reason.
-                                        AdrRetour = FileLine.ToString
+                                        AdrRetour = FileLine
                                     Case "T"
                                         IsAccuseRec = True
                                 End Select
@@ -166,7 +166,7 @@ Public Class frmErrDetail
         End If
     End Sub
 
-    Private Sub Txt_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtExped.GotFocus, TxtMail.GotFocus, TxtRef.GotFocus, TxtSujet.GotFocus, TxtDest.GotFocus, TxtCC.GotFocus, TxtPJ.GotFocus, TxtExped.GotFocus
+    Private Sub Txt_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtExped.GotFocus, TxtMail.GotFocus, TxtRef.GotFocus, TxtSujet.GotFocus, TxtDest.GotFocus, TxtCC.GotFocus, TxtPJ.GotFocus
         sender.SelectAll()
     End Sub
 
@@ -192,7 +192,7 @@ Public Class frmErrDetail
     End Sub
 
     Private Sub TxtDest_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDest.KeyPress
-        If e.KeyChar.ToString = ChrW(13) Then 'Valid
+        If e.KeyChar = ControlChars.Cr Then 'Valid
             If DestInd > -1 Then
                 Try
                     ' Clearing the selection raises SelectedIndexChanged with -1, which the
@@ -213,7 +213,7 @@ Public Class frmErrDetail
     End Sub
 
     Private Sub TxtCC_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCC.KeyPress
-        If e.KeyChar.ToString = ChrW(13) Then 'Valid
+        If e.KeyChar = ControlChars.Cr Then 'Valid
             If CcInd > -1 Then
                 Try
                     LstCC.ClearSelected()
@@ -231,7 +231,7 @@ Public Class frmErrDetail
     End Sub
 
     Private Sub TxtPJ_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPJ.KeyPress
-        If e.KeyChar.ToString = ChrW(13) Then 'Valid
+        If e.KeyChar = ControlChars.Cr Then 'Valid
             If PjInd > -1 Then
                 Try
                     LstPJ.ClearSelected()
