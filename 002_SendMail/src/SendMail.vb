@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 Module SendMail
     Public StrClef As String
     Public StrId As String
@@ -7,31 +5,31 @@ Module SendMail
     Public TempAttente As Integer
 
     Public Function CrypeMP(MPAvant As String) As String
-        Dim a, b, c, D As Integer
+        Dim i, Place, PosId As Integer
         Dim StrCrypter As String
-        D = 0
+        PosId = 0
         StrCrypter = StrClef
-        For b = 0 To MPAvant.Length - 1
-            c = Val(StrId.Substring(D, 2))
-            D = D + 2
-            Mid(StrCrypter, c, 1) = MPAvant.Substring(b, 1)
+        For i = 0 To MPAvant.Length - 1
+            Place = Val(StrId.Substring(PosId, 2))
+            PosId = PosId + 2
+            Mid(StrCrypter, Place, 1) = MPAvant.Substring(i, 1)
         Next
         Mid(StrCrypter, 38, 2) = Format(MPAvant.Length, "00")
         CrypeMP = StrCrypter
     End Function
 
     Public Function DeCrypeMP(MPAvant As String) As String
-        Dim a, b, c, D As Integer
+        Dim Longueur, i, Place, PosId As Integer
         Dim StrDeCrypter As String
         Try
-            D = 0
+            PosId = 0
             If MPAvant.Length > 38 Then
-                a = Val(MPAvant.Substring(37, 2))
+                Longueur = Val(MPAvant.Substring(37, 2))
                 StrDeCrypter = ""
-                For b = 0 To a - 1
-                    c = Val(StrId.Substring(D, 2)) - 1
-                    D = D + 2
-                    StrDeCrypter = StrDeCrypter + MPAvant.Substring(c, 1)
+                For i = 0 To Longueur - 1
+                    Place = Val(StrId.Substring(PosId, 2)) - 1
+                    PosId = PosId + 2
+                    StrDeCrypter = StrDeCrypter + MPAvant.Substring(Place, 1)
                 Next
             Else
                 StrDeCrypter = ""
