@@ -172,32 +172,32 @@ Public Class Form1
         End Try
     End Function
     Private Function ReadFile(ByVal FileName As String) As Boolean
-        Dim srFile As Integer
+        Dim NumFichier As Integer
         Dim Buff As String
 
         Dim TbPieceJointe As String
         Dim DestinataireCC As String
         Dim DestinataireBCC As String
-        Dim D As String
+        Dim Destinataire As String
         Cursor.Current = Cursors.WaitCursor
         ' DoEvents here and inside the loop keep the list view repainting while the file is read.
         My.Application.DoEvents()
 
-        srFile = FreeFile()
-        Dim i As Long
-        i = 0
+        NumFichier = FreeFile()
+        Dim Etape As Long
+        Etape = 0
         Try
             AppelAutomatique = False
             BodyHtml = False
             AccuseRec = False
-            i += 1
-            FileOpen(srFile, FileName, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
-            i += 1
+            Etape += 1
+            FileOpen(NumFichier, FileName, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
+            Etape += 1
             TbPieceJointe = ""
             AdrRetour = ""
-            While Not EOF(srFile)
-                Buff = LineInput(srFile)
-                i += 1
+            While Not EOF(NumFichier)
+                Buff = LineInput(NumFichier)
+                Etape += 1
 
                 ' A line is a directive only when its second character is a tab; the first
                 ' character picks the field. Any other line, including an empty one, is appended
@@ -230,9 +230,9 @@ Public Class Form1
 
                         Case "D"
                             'Adresses mails du destinataire 
-                            D = Buff.Substring(2, Buff.Length - 2)
-                            cDestinataire.Add(D)
-                            LstvAdd("M", "A=" & D)
+                            Destinataire = Buff.Substring(2, Buff.Length - 2)
+                            cDestinataire.Add(Destinataire)
+                            LstvAdd("M", "A=" & Destinataire)
                         Case "E"
                             'Adresse mail de l'envoyeur
                             Expediteur = Buff.Substring(2, Buff.Length - 2)
@@ -273,7 +273,7 @@ Public Class Form1
                 End If
                 My.Application.DoEvents()
             End While
-            FileClose(srFile)
+            FileClose(NumFichier)
             If TbPieceJointe.Length > 0 Then
                 ' Paths were joined with tabs, so a path containing a tab would be split in two.
                 ' Attachements stays unset when no A line qualified.
@@ -283,10 +283,10 @@ Public Class Form1
             Cursor.Current = Cursors.Default
             Exit Function
         Catch ex As Exception
-            ' i is 1 before the open, 2 after it, then +1 per line read. Etape=5 therefore means
-            ' the failure came after the third line was read.
-            LstvAdd("E", " ReadFile Etape=" & CStr(i) & "Erreur=" & Err.Number & " " & Err.Description)
-            FileClose(srFile)
+            ' Etape is 1 before the open, 2 after it, then +1 per line read. Etape=5 therefore
+            ' means the failure came after the third line was read.
+            LstvAdd("E", " ReadFile Etape=" & CStr(Etape) & "Erreur=" & Err.Number & " " & Err.Description)
+            FileClose(NumFichier)
             ReadFile = False
             AfficheEcran = True
         End Try
@@ -430,7 +430,7 @@ Public Class Form1
             Cmd = Command()
             If Cmd.Length > 0 Then
                 ' Strips the surrounding quotes the shell adds to paths containing spaces.
-                If Cmd.Substring(0, 1) = Chr(34) And Cmd.Substring(Cmd.Length - 1, 1) = Chr(34) Then
+                If Cmd.Substring(0, 1) = ControlChars.Quote And Cmd.Substring(Cmd.Length - 1, 1) = ControlChars.Quote Then
                     Cmd = Cmd.Substring(1, Cmd.Length - 2)
                 End If
             End If
