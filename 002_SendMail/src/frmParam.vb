@@ -35,11 +35,9 @@ Public Class frmParam
         If ChkSecure.Checked Then
             RegKeyCurrentUser.SetValue("UserName", TxtUser.Text, Microsoft.Win32.RegistryValueKind.String)
             Try
-                ' Récupère le texte à chiffrer
-                ' Crée un instance de l'objet Encoding
-                Dim ByteConverter As System.Text.Encoding = New System.Text.UnicodeEncoding()
-                Dim textToEncrypt As Byte() = ByteConverter.GetBytes(CrypeMP(TxtMp1.Text))
-                RegKeyCurrentUser.SetValue("UserPW", textToEncrypt, Microsoft.Win32.RegistryValueKind.Binary)
+                ' Le mot de passe codé, en octets UTF-16 comme LireMot le relit
+                Dim MotCode As Byte() = System.Text.Encoding.Unicode.GetBytes(CrypeMP(TxtMp1.Text))
+                RegKeyCurrentUser.SetValue("UserPW", MotCode, Microsoft.Win32.RegistryValueKind.Binary)
             Catch ex As Exception
                 MsgBox("Save Mot de passe Erreur :" & ex.Message)
             End Try
@@ -64,7 +62,6 @@ Public Class frmParam
             Form1.ChkSecure = ChkSecure.Checked
             'Adresse d'expediteur
             Form1.UserName = TxtUser.Text
-            Form1.UserPW = TxtMp1.Text
             Form1.UserPW = TxtMp2.Text
             Me.Hide()
         Else
